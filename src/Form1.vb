@@ -584,10 +584,9 @@ Public Class Form1
         Randomize()
         sb = ""
         For I = 0 To len - 1
-            ' Rnd is in [0, 1), so on Easy this gives 1 to just under 4, and CInt rounds that to 1
-            ' to 4. For example, Rnd 0.9 gives 3.7, stored as 4. Because of the rounding, the
-            ' lowest and highest values are about half as likely as the others.
-            Notes(I) = CInt(Rnd() * (curLevel + 2) + 1)
+            ' Rnd is in [0, 1), so on Easy Int gives 0 to 3 and the note is 1 to 4, each equally
+            ' likely. For example, Rnd 0.9 gives Int(3.6) + 1 = 4.
+            Notes(I) = Int(Rnd() * (curLevel + 3)) + 1
             sb = sb & CStr(Notes(I))
         Next
     End Sub

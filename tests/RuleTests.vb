@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 ''' <summary>The rules that the jobs rest on.</summary>
 Public Class RuleTests
 
@@ -45,6 +47,25 @@ Public Class RuleTests
             Assert.Equal(2, Member(form, "curNoteIndex"))
             Assert.Equal(1, Member(form, "PlayerNotesPlayed"))
             Assert.Equal("You", CType(Member(form, "Label1"), Label).Text)
+        End Using
+    End Sub
+
+    ''' <summary>Each level's buttons come up equally often in a new song.</summary>
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    <InlineData(3)>
+    Sub NewNotes_GivesEachButtonOfTheLevelItsFairShare(ByVal level As Integer)
+        Const Draws = 6000
+        Using form As New Form1
+            GetType(Form1).GetField("curLevel", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(form, level)
+            GetType(Form1).GetMethod("NewNotes", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(form, {Draws})
+            Dim notes = CType(Member(form, "Notes"), Integer()).Take(Draws)
+            Dim fairShare = Draws / (level + 3)
+            Assert.True(notes.All(Function(n) n >= 1 AndAlso n <= level + 3))
+            For Each note In Enumerable.Range(1, level + 3)
+                Assert.InRange(notes.Count(Function(n) n = note), 0.85 * fairShare, 1.15 * fairShare)
+            Next
         End Using
     End Sub
 End Class
