@@ -50,6 +50,14 @@ Module Game
         Return CType(Button(form, number).Image, Bitmap).GetPixel(1, 1).GetBrightness() > 0.35
     End Function
 
+    Function LitButtons(ByVal form As Form1) As IEnumerable(Of Integer)
+        Return Enumerable.Range(1, 6).Where(Function(n) Lit(form, n)).ToArray()
+    End Function
+
+    Function ItemTexts(ByVal items As Menu.MenuItemCollection) As IEnumerable(Of String)
+        Return items.Cast(Of MenuItem).Select(Function(m) m.Text).ToArray()
+    End Function
+
     Private Sub Raise(ByVal target As Control, ByVal handler As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(handler, Any).Invoke(target, {e})
     End Sub

@@ -12,8 +12,8 @@ Public Class JobTests
             Assert.Equal({3, 6, 4, 2, 5, 1}.Select(Function(n) WholeWav("sound" & n & ".wav")), sounds)
             Assert.Equal("Smart Simon", form.Text)
             Assert.True(CType(Member(form, "picCoverLarge"), PictureBox).Visible)
-            Assert.Equal({"OK", "Help"}, form.Menu.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
-            Assert.True(Enumerable.Range(1, 6).All(Function(n) Not Lit(form, n)))
+            Assert.Equal({"OK", "Help"}, ItemTexts(form.Menu.MenuItems))
+            Assert.Empty(LitButtons(form))
         End Using
     End Sub
 
@@ -32,14 +32,15 @@ Public Class JobTests
     <Fact>
     Sub Ok_HidesTheCoverAndOpensTheGameMenuAndButtons()
         Using form = Start()
-            Tap(form, 1)
+            MouseDown(form, 1)
             Assert.False(Lit(form, 1))
+            MouseUp(form, 1)
             Choose(form, "MenuItem8")
             Assert.False(CType(Member(form, "picCoverLarge"), PictureBox).Visible)
-            Assert.Equal({"Exit", "Menu"}, form.Menu.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+            Assert.Equal({"Exit", "Menu"}, ItemTexts(form.Menu.MenuItems))
             Dim gameMenu = form.Menu.MenuItems(1).MenuItems
-            Assert.Equal({"New Game", "About/Help"}, gameMenu.Cast(Of MenuItem).Select(Function(m) m.Text))
-            Assert.Equal({"Easy", "Medium", "Hard"}, gameMenu(0).MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+            Assert.Equal({"New Game", "About/Help"}, ItemTexts(gameMenu))
+            Assert.Equal({"Easy", "Medium", "Hard"}, ItemTexts(gameMenu(0).MenuItems))
             MouseDown(form, 1)
             Assert.True(Lit(form, 1))
             MouseUp(form, 1)
@@ -52,14 +53,14 @@ Public Class JobTests
             Choose(form, "MenuItem8")
             For number = 1 To 6
                 MouseDown(form, number)
-                Assert.Equal({number}, Enumerable.Range(1, 6).Where(Function(n) Lit(form, n)))
+                Assert.Equal({number}, LitButtons(form))
                 MouseUp(form, number)
                 Assert.False(Lit(form, number))
             Next
             Dim keyButtons = {(Keys.D1, 2), (Keys.D3, 4), (Keys.D4, 5), (Keys.D6, 6), (Keys.D7, 1), (Keys.D9, 3)}
             For Each keyButton In keyButtons
                 KeyDown(form, keyButton.Item1)
-                Assert.Equal({keyButton.Item2}, Enumerable.Range(1, 6).Where(Function(n) Lit(form, n)))
+                Assert.Equal({keyButton.Item2}, LitButtons(form))
                 KeyUp(form, keyButton.Item1)
                 Assert.False(Lit(form, keyButton.Item2))
             Next
@@ -117,7 +118,7 @@ Public Class JobTests
             Dim sounds = SoundsDuring(Sub() Choose(form, "MenuItem7"))
             Assert.Equal(6, sounds.Length)
             Assert.True(CType(Member(form, "picCoverLarge"), PictureBox).Visible)
-            Assert.Equal({"OK", "Help"}, form.Menu.MenuItems.Cast(Of MenuItem).Select(Function(m) m.Text))
+            Assert.Equal({"OK", "Help"}, ItemTexts(form.Menu.MenuItems))
         End Using
     End Sub
 
