@@ -46,8 +46,7 @@ Public Class Form1
     ''' </summary>
     Dim curNoteIndex As Integer
     ''' <summary>
-    ''' Values for Turn. Player is also passed as a button number by the key handlers, so changing
-    ''' it moves key 1 to another button.
+    ''' Values for Turn.
     ''' </summary>
     Const Simon = 1
     Const Player = 2
@@ -389,7 +388,7 @@ Public Class Form1
             ' from the start. With a 6-note song, prefixes of 1, 2 ... 6 notes are played before
             ' NextRound.
             curNoteIndex = curNoteIndex + 1
-            Turn = 1
+            Turn = Simon
             Label1.Text = "Simon"
             Label1.Refresh()
             Thread.Sleep(500)
@@ -402,7 +401,7 @@ Public Class Form1
             PlayerNotesPlayed = 0
             Label1.Text = "You"
             Label1.Refresh()
-            Turn = 2
+            Turn = Player
             Application.DoEvents()
             IgnoreKeys = False
         End If
@@ -474,7 +473,7 @@ Public Class Form1
                     Label1.Text = "Again"
                     Label1.Refresh()
                     Thread.Sleep(1000)
-                    Turn = 1
+                    Turn = Simon
                     Label1.Text = "Simon"
                     Label1.Refresh()
                     Thread.Sleep(500)
@@ -488,7 +487,7 @@ Public Class Form1
                     PlayerNotesPlayed = 0
                     Label1.Text = "You"
                     Label1.Refresh()
-                    Turn = 2
+                    Turn = Player
                     Application.DoEvents()
                     IgnoreKeys = False
                     Exit Sub
@@ -540,7 +539,7 @@ Public Class Form1
     Private Sub Form1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         Select Case e.KeyValue
             Case Keys.D1
-                UnPress(Player)
+                UnPress(2)
             Case Keys.D3
                 UnPress(4)
             Case Keys.D4
@@ -556,11 +555,10 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' The keypad mirrors the screen: 1 and 3 top, 4 and 6 middle, 7 and 9 bottom. Player is 2,
-        ' so key 1 is the red button.
+        ' The keypad mirrors the screen: 1 and 3 top, 4 and 6 middle, 7 and 9 bottom.
         Select Case e.KeyValue
             Case Keys.D1
-                Press(Player)
+                Press(2)
             Case Keys.D3
                 Press(4)
             Case Keys.D4
