@@ -187,8 +187,6 @@ Public Class Form1
     End Sub
 
     Private Sub SoundOff(ByVal wavData As Byte())
-        Dim soundM As Sound
-        soundM = New Sound
         Sound.PlayWavResource(wavData)
     End Sub
 
@@ -576,16 +574,13 @@ Public Class Form1
     ''' Fills Notes(0) to Notes(len - 1) with values from 1 to curLevel + 3.
     ''' </summary>
     Private Sub NewNotes(ByVal len As Integer)
-        Dim sb As String
         Dim I As Integer
         ReDim Notes(len)
         Randomize()
-        sb = ""
         For I = 0 To len - 1
             ' Rnd is in [0, 1), so on Easy Int gives 0 to 3 and the note is 1 to 4, each equally
             ' likely. For example, Rnd 0.9 gives Int(3.6) + 1 = 4.
             Notes(I) = Int(Rnd() * (curLevel + 3)) + 1
-            sb = sb & CStr(Notes(I))
         Next
     End Sub
 
