@@ -143,7 +143,7 @@ Partial Class Form1
         'Label2
         '
         Me.Label2.Font = New System.Drawing.Font("Nina", 8.25!, System.Drawing.FontStyle.Bold)
-        Me.Label2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.Label2.ForeColor = System.Drawing.Color.FromArgb(224, 224, 224)
         Me.Label2.Location = New System.Drawing.Point(88, 152)
         Me.Label2.Size = New System.Drawing.Size(64, 16)
         Me.Label2.Text = "Label2"
@@ -152,7 +152,7 @@ Partial Class Form1
         '
         'Label3
         '
-        Me.Label3.ForeColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.Label3.ForeColor = System.Drawing.Color.FromArgb(224, 224, 224)
         Me.Label3.Location = New System.Drawing.Point(104, 24)
         Me.Label3.Size = New System.Drawing.Size(56, 16)
         Me.Label3.Text = "Label3"
