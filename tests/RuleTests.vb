@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-''' <summary>The rules that the jobs rest on.</summary>
+''' <summary>The rules that play rests on: levels, mistakes, progress and the notes of a song.</summary>
 Public Class RuleTests
 
     ''' <summary>Buttons above a level are ignored, not judged; its highest button is judged.</summary>

@@ -1,8 +1,8 @@
 ''' <summary>
-''' One test a job of JOBS.md. Help, the question during a game and Exit stop on a box or end the
-''' process, and are tried by hand.
+''' One test for each thing the game does as it is played. Help, the question during a game and Exit
+''' stop on a box or end the process, and are tried by hand.
 ''' </summary>
-Public Class JobTests
+Public Class PlayTests
 
     <Fact>
     Sub Start_SweepsWithTonesThenShowsTheCoverAndOkHelp()
